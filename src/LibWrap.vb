@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices.Marshal
 Imports Microsoft.Win32.SafeHandles
 
 Public Class LibWrap
-    Declare Auto Function FindFirstFile Lib "Kernel32.dll" (ByVal fileName As String, ByVal findFileData As SRP.FindData) As Integer
+    Declare Auto Function FindFirstFile Lib "Kernel32.dll" (ByVal fileName As String, <[In], Out> ByVal findFileData As SRP.FindData) As Integer
     Declare Auto Function CreateFile Lib "kernel32.dll" (ByVal lpFileName As String, ByVal dwDesiredAccess As Integer, ByVal dwShareMode As Integer, ByVal lpSecurityAttributes As Integer, ByVal dwCreationDisposition As Integer, ByVal dwFlagsAndAttributes As Integer, ByVal hTemplateFile As Integer) As SafeFileHandle
     Declare Auto Function CloseHandle Lib "kernel32.dll" (ByVal hObject As SafeFileHandle) As SafeFileHandle
     Declare Auto Function CloseHandle2 Lib "kernel32.dll" Alias "CloseHandle" (ByVal hObject As Long) As Integer
@@ -38,8 +38,8 @@ Public Class LibWrap
     ''' </summary>
     Declare Auto Function DeviceIoControl Lib "kernel32" (ByVal hDevice As SafeFileHandle, ByVal dwIoControlCode As Integer, ByVal lpInBuffer As Integer, ByVal nInBufferSize As Integer, ByRef lpOutBuffer As Form1.CDROM_TOC, ByVal nOutBufferSize As Integer, ByRef lpBytesReturned As Integer, ByVal lpOverlapped As Integer) As Integer
     Declare Function GetLastError Lib "kernel32" () As Integer
-    Declare Auto Function GetDiskFreeSpaceEx Lib "kernel32" (ByVal lpRootPathName As String, ByVal lpFreeBytesAvailable As Long, _
-            ByVal lpTotalNumberOfBytes As Long, ByVal lpTotalNumberOfFreeBytes As Long) As Integer
-    Declare Auto Function GetFileSizeEx Lib "kernel32" (ByVal hFile As Long, ByVal lpFileSize As Integer) As Boolean
+    Declare Auto Function GetDiskFreeSpaceEx Lib "kernel32" (ByVal lpRootPathName As String, ByRef lpFreeBytesAvailable As Long, _
+            ByRef lpTotalNumberOfBytes As Long, ByRef lpTotalNumberOfFreeBytes As Long) As Integer
+    Declare Auto Function GetFileSizeEx Lib "kernel32" (ByVal hFile As Long, ByRef lpFileSize As Long) As Boolean
 
 End Class
