@@ -40,6 +40,6 @@ Public Class LibWrap
     Declare Function GetLastError Lib "kernel32" () As Integer
     Declare Auto Function GetDiskFreeSpaceEx Lib "kernel32" (ByVal lpRootPathName As String, ByRef lpFreeBytesAvailable As Long, _
             ByRef lpTotalNumberOfBytes As Long, ByRef lpTotalNumberOfFreeBytes As Long) As Integer
-    Declare Auto Function GetFileSizeEx Lib "kernel32" (ByVal hFile As Long, ByRef lpFileSize As Long) As Boolean
+    Declare Auto Function GetFileSizeEx Lib "kernel32" (ByVal hFile As IntPtr, ByRef lpFileSize As Long) As Boolean
 
 End Class
